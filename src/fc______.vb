@@ -48,7 +48,7 @@ Partial Public Class fc郵便番号辞書
       はん = Mid(iYubinNo, 4, 1)
       下 = Mid(iYubinNo, 5, 4)
       If ("" = Trim(はん) AndAlso "" <> Trim(下)) OrElse _
-         Not (はん = "-" AndAlso StringHelpers.s文字関係.Is数値(下)) OrElse _
+         Not ((はん = "-" OrElse はん = "") AndAlso StringHelpers.s文字関係.Is数値(下)) OrElse _
          (False = StringHelpers.s文字関係.Is数値(上)) Then
         Return ""
       End If

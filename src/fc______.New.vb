@@ -13,8 +13,7 @@ Partial Public Class fc郵便番号辞書
         If "" <> xLine Then
           i = Val(Mid(xLine, 1, 3))
           If tbls(i) Is Nothing Then tbls(i) = New List(Of String)
-          tbls(i).Add(Mid(xLine, 1, InStr(xLine, vbTab) - 1))
-          tbls(i).Add(Mid(xLine, InStr(xLine, vbTab) + 1))
+          tbls(i).AddRange(Split(xLine, vbTab, 2)) ' the code, then its address
         End If
         xLine = r.ReadLine()
       End While

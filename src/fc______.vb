@@ -108,6 +108,7 @@ Partial Public Class fc郵便番号辞書
     Dim i As Integer
     Dim w() As String
     Dim s住所 As String
+    Dim s入力住所 As String
     If Mid(iCodeの中の住所, 1, 3) <> Mid(i住所Tbl(1), 1, 3) OrElse vbTab = Mid(iCodeの中の住所, Len(iCodeの中の住所)) Then
       Return ""
     End If
@@ -122,17 +123,17 @@ Partial Public Class fc郵便番号辞書
         ReDim Preserve w(2)
         If "" <> w(2) Then Continue For
       End If
-      iCodeの中の住所 = Replace(iCodeの中の住所, vbTab, "")
+      s入力住所 = Replace(iCodeの中の住所, vbTab, "")
       s住所 = Replace(i住所Tbl(i + 1), vbTab, "")
 
-      If Len(iCodeの中の住所) = Len(s住所) AndAlso iCodeの中の住所 = s住所 AndAlso 0 >= InStr(rJusyo, "-0000") Then
+      If Len(s入力住所) = Len(s住所) AndAlso s入力住所 = s住所 AndAlso 0 >= InStr(i住所Tbl(i), "-0000") Then
         rJusyo = i住所Tbl(i)
         Exit For '完全一致
       End If
-      If Len(iCodeの中の住所) < Len(s住所) Then
+      If Len(s入力住所) < Len(s住所) Then
         Continue For
       End If
-      If s住所 = Mid(iCodeの中の住所, 1, Len(s住所)) OrElse iCodeの中の住所 = Mid(s住所, 1, Len(iCodeの中の住所)) Then
+      If s住所 = Mid(s入力住所, 1, Len(s住所)) OrElse s入力住所 = Mid(s住所, 1, Len(s入力住所)) Then
         If Len(s住所) > Len(rCode) Then
           rCode = s住所
           rJusyo = i住所Tbl(i)

@@ -19,7 +19,7 @@ Public Class Tests
   <Fact> Sub AddressGivesCode()
     Assert.Equal("100-0001", dic.GetJusyo("東京都" & vbTab & "千代田区" & vbTab & "千代田"))
     Assert.Equal("100-0001", dic.GetJusyo("東京都" & vbTab & "千代田区" & vbTab & "千代田1-1"))
-    Assert.Equal("100-0000", dic.GetJusyo("東京都" & vbTab & "千代田区"))
+    Assert.Equal("", dic.GetJusyo("東京都" & vbTab & "千代田区"))
     Assert.Equal("", dic.GetJusyo("東京都" & vbTab & "港区" & vbTab & "赤坂"))
   End Sub
 

@@ -113,6 +113,7 @@ Partial Public Class fc郵便番号辞書
       Return ""
     End If
     rCode = "" : rJusyo = ""
+    s入力住所 = Replace(iCodeの中の住所, vbTab, "")
     For i = 0 To i住所Tbl.Length - 1 Step 2
       w = Split(i住所Tbl(i + 1), vbTab)
       ' Padding to three fields keeps w(2) in range. Missing fields compare equal to "".
@@ -123,7 +124,6 @@ Partial Public Class fc郵便番号辞書
         ReDim Preserve w(2)
         If "" <> w(2) Then Continue For
       End If
-      s入力住所 = Replace(iCodeの中の住所, vbTab, "")
       s住所 = Replace(i住所Tbl(i + 1), vbTab, "")
 
       If Len(s入力住所) = Len(s住所) AndAlso s入力住所 = s住所 AndAlso 0 >= InStr(i住所Tbl(i), "-0000") Then

@@ -103,8 +103,8 @@ Partial Public Class fc郵便番号辞書
     Return ""
   End Function
   Private Function f_search住所から郵便番号(ByVal iCodeの中の住所 As String, ByVal i住所Tbl() As String) As String
+    Dim s一致住所 As String
     Dim rCode As String
-    Dim rJusyo As String
     Dim i As Integer
     Dim w() As String
     Dim s住所 As String
@@ -112,7 +112,7 @@ Partial Public Class fc郵便番号辞書
     If Mid(iCodeの中の住所, 1, 3) <> Mid(i住所Tbl(1), 1, 3) OrElse vbTab = Mid(iCodeの中の住所, Len(iCodeの中の住所)) Then
       Return ""
     End If
-    rCode = "" : rJusyo = ""
+    s一致住所 = "" : rCode = ""
     s入力住所 = Replace(iCodeの中の住所, vbTab, "")
     For i = 0 To i住所Tbl.Length - 1 Step 2
       w = Split(i住所Tbl(i + 1), vbTab)
@@ -127,22 +127,22 @@ Partial Public Class fc郵便番号辞書
       s住所 = Replace(i住所Tbl(i + 1), vbTab, "")
 
       If Len(s入力住所) = Len(s住所) AndAlso s入力住所 = s住所 AndAlso 0 >= InStr(i住所Tbl(i), "-0000") Then
-        rJusyo = i住所Tbl(i)
+        rCode = i住所Tbl(i)
         Exit For '完全一致
       End If
       If Len(s入力住所) < Len(s住所) Then
         Continue For
       End If
       If s住所 = Mid(s入力住所, 1, Len(s住所)) OrElse s入力住所 = Mid(s住所, 1, Len(s入力住所)) Then
-        If Len(s住所) > Len(rCode) Then
-          rCode = s住所
-          rJusyo = i住所Tbl(i)
-          ' An area-wide "-0000" code gives no result. Its length still stays in rCode, so a
+        If Len(s住所) > Len(s一致住所) Then
+          s一致住所 = s住所
+          rCode = i住所Tbl(i)
+          ' An area-wide "-0000" code gives no result. Its length still stays in s一致住所, so a
           ' shorter match cannot replace it.
-          If InStr(rJusyo, "-0000") > 0 Then rJusyo = ""
+          If InStr(rCode, "-0000") > 0 Then rCode = ""
         End If
       End If
     Next i
-    Return rJusyo
+    Return rCode
   End Function
 End Class

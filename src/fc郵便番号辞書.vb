@@ -12,7 +12,7 @@ Partial Public Class fc郵便番号辞書
     Dim はん As String, 上 As String, 下 As String, 郵便番号 As String
 
     If 0 < InStr(iYubinNo, vbTab) Then
-      Dim c青 As New StringHelpers.cSqlString
+      Dim c候補 As New StringHelpers.cSqlString
       Dim jusyo As String
       Dim tmpJusyo As String
       For i = 0 To yubinProcList.Length - 1
@@ -25,22 +25,22 @@ Partial Public Class fc郵便番号辞書
             End If
           End If
           tmpJusyo = GetJusyo(rStr)
-          c青.Add(rStr, True, tmpJusyo)
+          c候補.Add(rStr, True, tmpJusyo)
         End If
       Next i
-      If c青.IsEmpty Then
+      If c候補.IsEmpty Then
         Return ""
       Else
-        If 2 <= c青.List.Length Then
+        If 2 <= c候補.List.Length Then
           ' Of the last two candidates, the one with the longer address wins. A tie returns the
           ' second-to-last.
-          If Len(c青.ExtraList(c青.List.Length - 2)) < Len(c青.ExtraList(c青.List.Length - 1)) Then
-            Return c青.List(c青.List.Length - 1)
+          If Len(c候補.ExtraList(c候補.List.Length - 2)) < Len(c候補.ExtraList(c候補.List.Length - 1)) Then
+            Return c候補.List(c候補.List.Length - 1)
           Else
-            Return c青.List(c青.List.Length - 2)
+            Return c候補.List(c候補.List.Length - 2)
           End If
         Else
-          Return c青.List(0)
+          Return c候補.List(0)
         End If
       End If
     Else
